@@ -1,7 +1,3 @@
-Imports System.ComponentModel
-Imports Box = CustomTextBox.CustomTextBox
-Imports Kind = CustomTextBox.CustomTextBox.KTB_INPUTTYPES_SETTINGS
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Raises the events that Windows Forms raises on a focused box, so each test runs the control's own

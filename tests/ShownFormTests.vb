@@ -1,6 +1,3 @@
-Imports Box = CustomTextBox.CustomTextBox
-Imports Kind = CustomTextBox.CustomTextBox.KTB_INPUTTYPES_SETTINGS
-
 ' Jobs that need a real form shown on the X display, with a window manager that makes it active.
 Public Class ShownFormTests
 
