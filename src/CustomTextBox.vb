@@ -434,7 +434,7 @@ Public Class CustomTextBox
 
                 Case KTB_INPUTTYPES_SETTINGS.AlphabetsOnly
 
-                    RegExp = New Regex("^[a-zA-Z]+$")
+                    RegExp = New Regex("^[a-zA-Z ]+$")
                     If Not RegExp.IsMatch(_NwTxtBox.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Alphabets Expected..!!", ToolTipIcon.Error)
@@ -475,9 +475,9 @@ Public Class CustomTextBox
 
                 Case KTB_INPUTTYPES_SETTINGS.PhoneNumber
 
-                    ' Only digits, parentheses, "+" and "-" are allowed, and the match covers the
-                    ' whole string.
-                    RegExp = New Regex("^[0-9()+\-]+$")
+                    ' Only digits, parentheses, "+", "-" and spaces are allowed, and the match
+                    ' covers the whole string.
+                    RegExp = New Regex("^[0-9()+\- ]+$")
                     ' validate phone numbers throughout the string
                     If Not RegExp.IsMatch(_NwTxtBox.Text) Then
                         If _mShowMsg = True Then
@@ -564,8 +564,7 @@ Public Class CustomTextBox
 
             Case KTB_INPUTTYPES_SETTINGS.AlphabetsOnly
 
-                ' Letters and spaces can be typed, but the Leave pattern for this type does not
-                ' accept spaces.
+                ' Letters and spaces can be typed, as the Leave pattern for this type accepts.
                 If Not Char.IsLetter(e.KeyChar) And Not e.KeyChar = " " And Not Char.IsControl(e.KeyChar) Then
                     e.Handled = True
                 End If

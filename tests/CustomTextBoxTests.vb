@@ -145,10 +145,10 @@ Public Class CustomTextBoxTests
     <Theory>
     <InlineData(Kind.IntegerNumeric, "-42", "+42", "Integers Values Expected..!!")>
     <InlineData(Kind.DecimalNumeric, "-4.2", "4.2.1", "Numeric Values Expected..!!")>
-    <InlineData(Kind.AlphabetsOnly, "abC", "ab c", "Alphabets Expected..!!")>
+    <InlineData(Kind.AlphabetsOnly, "ab C", "ab9", "Alphabets Expected..!!")>
     <InlineData(Kind.AlphaNumeric, "ab 9", "ab-9", "AlphaNumeric Values Expected..!!")>
     <InlineData(Kind.Currency, "-1.5", "12a", "Currency Expected..!!")>
-    <InlineData(Kind.PhoneNumber, "+1(555)-0100", "555 0100", "Phone Number Expected..!!")>
+    <InlineData(Kind.PhoneNumber, "+1 (555)-0100", "555.0100", "Phone Number Expected..!!")>
     <InlineData(Kind.SerialNumber, "AB-12 C", "AB_12", "Serial Number Expected..!!")>
     <InlineData(Kind.EmailAddress, "jo.doe@mail.example.com", "jo@doe", "Invalid Email Address..!!")>
     <InlineData(Kind.Custom, "$#", Nothing, Nothing)>
