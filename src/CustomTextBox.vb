@@ -664,10 +664,6 @@ Public Class CustomTextBox
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MyBase.OnPaint(e)
         Dim _Font As Font = Font
-        ' This assigns the disabled colours to BackColor and ForeColor themselves, so they stay in
-        ' effect after the box is enabled again.
-        BackColor = m_DisabledBackColor
-        ForeColor = m_DisabledForeColor
 
         Using b As SolidBrush = New SolidBrush(m_DisabledBackColor)
             e.Graphics.FillRectangle(b, ClientRectangle)

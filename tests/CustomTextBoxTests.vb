@@ -169,6 +169,7 @@ Public Class CustomTextBoxTests
     Sub DisabledBoxIsDrawnInDisabledColours()
         Dim b As New Probe(Kind.Normal, "WWWW") With {.DisabledBackColor = Color.Navy, .DisabledForeColor = Color.Yellow, .Size = New Size(120, 30)}
         b.Font = New Font(FontFamily.GenericSansSerif, 16, FontStyle.Bold)
+        Dim back As Color = b.BackColor, fore As Color = b.ForeColor
         b.Enabled = False
         Assert.True(b.UserPainted)
         Dim image As Bitmap = b.Painted()
@@ -180,9 +181,9 @@ Public Class CustomTextBoxTests
             Next
         Next
         Assert.True(ink > 20, "text pixels: " & ink)
-        Assert.Equal(Color.Navy, b.BackColor)
         b.Enabled = True
         Assert.False(b.UserPainted)
+        Assert.Equal({back, fore}, {b.BackColor, b.ForeColor})
     End Sub
 
     ' Job 11.
