@@ -303,9 +303,9 @@ Public Class CustomTextBox
     Category("Features"), _
      Description("Calls to Show Controls Messages..")> _
     Public Sub PopupBalloon(ByVal _Message As String, Optional ByVal _TipIcon As ToolTipIcon = ToolTipIcon.Info, Optional ByVal _TipTitle As String = "Input Validation Error..!!")
-        ' A new balloon is made on each call. It shows for 2000 ms at offset (20, -62) from the
-        ' control's top-left corner, which places it above the box.
-        Dim _MsgBalloon As New ToolTip
+        ' One balloon is made per box on the first call and is disposed with the box. It shows for
+        ' 2000 ms at offset (20, -62) from the control's top-left corner, which places it above the box.
+        Static _MsgBalloon As New ToolTip(components)
         With _MsgBalloon
             .IsBalloon = True
             .ToolTipTitle = _TipTitle
