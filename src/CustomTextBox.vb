@@ -329,7 +329,7 @@ Public Class CustomTextBox
 
         ' Empty text leaves before any formatting or pattern check. On a non-mandatory field the
         ' back colour and IsValidated keep whatever they held before focus left.
-        If CType(sender, TextBox).Text = String.Empty Then
+        If Me.Text = String.Empty Then
             If MandatoryField = True Then
                 Me.BackColor = _mMandatoryColor
                 _mIsValidated = False
@@ -337,7 +337,7 @@ Public Class CustomTextBox
             Exit Sub
         Else
 
-            If MandatoryField = True And CType(sender, TextBox).Text = String.Empty Then
+            If MandatoryField = True And Me.Text = String.Empty Then
                 Me.BackColor = _mMandatoryColor
                 _mIsValidated = False
             Else
@@ -349,19 +349,19 @@ Public Class CustomTextBox
             ' GroupDigits is off, so no thousands separator is added. For example, "12.345" with
             ' OneDecimal becomes "12.3", "5" with TwoDecimal becomes "5.00", and "7.8" with None
             ' becomes "8". Text that IsNumeric rejects is left untouched here.
-            If IsNumeric(CType(sender, TextBox).Text) = True And (_mInputType = KTB_INPUTTYPES_SETTINGS.Currency Or _mInputType = KTB_INPUTTYPES_SETTINGS.DecimalNumeric) Then
+            If IsNumeric(Me.Text) = True And (_mInputType = KTB_INPUTTYPES_SETTINGS.Currency Or _mInputType = KTB_INPUTTYPES_SETTINGS.DecimalNumeric) Then
                 Select Case (_mPrecision)
                     Case KTB_PRECISION_SETTINGS.OneDecimal
 
-                        CType(sender, TextBox).Text = FormatNumber(CType(sender, TextBox).Text, 1, , , TriState.False)
+                        Me.Text = FormatNumber(Me.Text, 1, , , TriState.False)
                     Case KTB_PRECISION_SETTINGS.TwoDecimal
 
-                        CType(sender, TextBox).Text = FormatNumber(CType(sender, TextBox).Text, 2, , , TriState.False)
+                        Me.Text = FormatNumber(Me.Text, 2, , , TriState.False)
                     Case KTB_PRECISION_SETTINGS.ThreeDecimal
 
-                        CType(sender, TextBox).Text = FormatNumber(CType(sender, TextBox).Text, 3, , , TriState.False)
+                        Me.Text = FormatNumber(Me.Text, 3, , , TriState.False)
                     Case KTB_PRECISION_SETTINGS.None
-                        CType(sender, TextBox).Text = FormatNumber(CType(sender, TextBox).Text, 0, , , TriState.False)
+                        Me.Text = FormatNumber(Me.Text, 0, , , TriState.False)
                 End Select
             End If
 
@@ -373,17 +373,16 @@ Public Class CustomTextBox
                         Case KTB_AUTOFORMAT_SETTINGS.None
                             'Do Nothing
                         Case KTB_AUTOFORMAT_SETTINGS.UpperCase
-                            CType(sender, TextBox).Text = CType(sender, TextBox).Text.ToUpper
+                            Me.Text = Me.Text.ToUpper
                         Case KTB_AUTOFORMAT_SETTINGS.LowerCase
-                            CType(sender, TextBox).Text = CType(sender, TextBox).Text.ToLower
+                            Me.Text = Me.Text.ToLower
                         Case KTB_AUTOFORMAT_SETTINGS.TitleCase
-                            CType(sender, TextBox).Text = StrConv(CType(sender, TextBox).Text, VbStrConv.ProperCase)
+                            Me.Text = StrConv(Me.Text, VbStrConv.ProperCase)
                     End Select
             End Select
 
 
             Dim RegExp As Regex
-            Dim _NwTxtBox As TextBox = CType(sender, TextBox)
 
             ' Nothing compares equal to String.Empty in VB, so an unset pattern skips this block.
             ' A failed custom pattern leaves the Sub at once, so the per-type check below never
@@ -393,7 +392,7 @@ Public Class CustomTextBox
                 ' The pattern is built again on every Leave. A malformed RegularExpression makes
                 ' the Regex constructor throw here, while focus is leaving.
                 RegExp = New Regex(_mRegularExpression)
-                If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                If Not RegExp.IsMatch(Me.Text) Then
                     If _mShowMsg = True Then
                         PopupBalloon(_mRegularExpressionErrMsg, ToolTipIcon.Error)
                     End If
@@ -410,7 +409,7 @@ Public Class CustomTextBox
                     ' Only digits are allowed, with an optional single leading minus. For example,
                     ' "-42" passes, while "+42" and "4.2" fail.
                     RegExp = New Regex("^-[0-9]+$|^[0-9]+$")
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Integers Values Expected..!!", ToolTipIcon.Error)
                         End If
@@ -422,7 +421,7 @@ Public Class CustomTextBox
 
                 Case KTB_INPUTTYPES_SETTINGS.DecimalNumeric
 
-                    If Not IsNumeric(_NwTxtBox.Text) Then
+                    If Not IsNumeric(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Numeric Values Expected..!!", ToolTipIcon.Error)
                         End If
@@ -435,7 +434,7 @@ Public Class CustomTextBox
                 Case KTB_INPUTTYPES_SETTINGS.AlphabetsOnly
 
                     RegExp = New Regex("^[a-zA-Z ]+$")
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Alphabets Expected..!!", ToolTipIcon.Error)
                         End If
@@ -448,7 +447,7 @@ Public Class CustomTextBox
                 Case KTB_INPUTTYPES_SETTINGS.AlphaNumeric
 
                     RegExp = New Regex("^[a-zA-Z0-9 ]+$")
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("AlphaNumeric Values Expected..!!", ToolTipIcon.Error)
                         End If
@@ -463,7 +462,7 @@ Public Class CustomTextBox
                     ' Only digits and dots are allowed, with an optional leading minus. The
                     ' pattern does not limit how many dots appear.
                     RegExp = New Regex("^-[0-9\.]+$|^[0-9\.]+$")
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Currency Expected..!!", ToolTipIcon.Error)
                         End If
@@ -479,7 +478,7 @@ Public Class CustomTextBox
                     ' covers the whole string.
                     RegExp = New Regex("^[0-9()+\- ]+$")
                     ' validate phone numbers throughout the string
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Phone Number Expected..!!", ToolTipIcon.Error)
                         End If
@@ -493,7 +492,7 @@ Public Class CustomTextBox
 
                     ' Letters, digits, spaces and hyphens are allowed.
                     RegExp = New Regex("^[a-zA-Z0-9 \-]+$")
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Serial Number Expected..!!", ToolTipIcon.Error)
                         End If
@@ -506,7 +505,7 @@ Public Class CustomTextBox
                 Case KTB_INPUTTYPES_SETTINGS.EmailAddress
 
                     RegExp = New Regex("^([\w-\.]+)@((\[[0-9]{1,3}\.[0-9]{1,3}\.[0-9]{1,3}\.)|(([\w-]+\.)+))([a-zA-Z]{2,4}|[0-9]{1,3})(\]?)$")
-                    If Not RegExp.IsMatch(_NwTxtBox.Text) Then
+                    If Not RegExp.IsMatch(Me.Text) Then
                         If _mShowMsg = True Then
                             PopupBalloon("Invalid Email Address..!!", ToolTipIcon.Error)
                         End If
@@ -520,7 +519,7 @@ Public Class CustomTextBox
                 ' non-empty.
                 Case KTB_INPUTTYPES_SETTINGS.Custom, KTB_INPUTTYPES_SETTINGS.Normal
 
-                    If CType(sender, TextBox).Text = String.Empty Then
+                    If Me.Text = String.Empty Then
                         _mIsValidated = False
                     Else
                         _mIsValidated = True
@@ -553,11 +552,11 @@ Public Class CustomTextBox
                     e.Handled = True
                 End If
                 ' Only one decimal point is allowed, and it may not be the first character.
-                If CType(sender, TextBox).Text.Contains(".") And e.KeyChar = "." Then
+                If Me.Text.Contains(".") And e.KeyChar = "." Then
                     ' if string contains "." and the keypressed == "." then Handled
                     e.Handled = True
                 End If
-                If CType(sender, TextBox).Text = String.Empty And e.KeyChar = "." Then
+                If Me.Text = String.Empty And e.KeyChar = "." Then
                     ' if the first character entered is "." invalid!
                     e.Handled = True
                 End If
@@ -580,32 +579,32 @@ Public Class CustomTextBox
                 If Not Char.IsDigit(e.KeyChar) And Not e.KeyChar = "." And Not e.KeyChar = "+" And Not e.KeyChar = "-" And Not Char.IsControl(e.KeyChar) Then
                     e.Handled = True
                 End If
-                If CType(sender, TextBox).Text.Contains(".") And e.KeyChar = "." Then
+                If Me.Text.Contains(".") And e.KeyChar = "." Then
                     ' if string contains "." and the keypressed == "." then Handled
                     e.Handled = True
                 End If
-                If CType(sender, TextBox).Text.Contains("-") And e.KeyChar = "-" Then
+                If Me.Text.Contains("-") And e.KeyChar = "-" Then
                     e.Handled = True
                 End If
-                If CType(sender, TextBox).Text.Contains("+") And e.KeyChar = "+" Then
+                If Me.Text.Contains("+") And e.KeyChar = "+" Then
                     e.Handled = True
                 End If
                 ' Together with the checks above, this means at most one dot, never as the first
                 ' character, and a sign only at the start.
-                If CType(sender, TextBox).Text = String.Empty And e.KeyChar = "." Then
+                If Me.Text = String.Empty And e.KeyChar = "." Then
                     ' if the first character entered is "." invalid!
                     e.Handled = True
                 End If
                 ' Rejects "+." and "-.": a decimal point may not come straight after a lone sign.
-                If e.KeyChar = "." And CType(sender, TextBox).Text.Length = 1 And (CType(sender, TextBox).Text = "+" Or CType(sender, TextBox).Text = "-") Then
+                If e.KeyChar = "." And Me.Text.Length = 1 And (Me.Text = "+" Or Me.Text = "-") Then
                     e.Handled = True
                 End If
                 ' A sign is only accepted as the very first character. The check looks at whether
                 ' Text is empty, not at where the caret is.
-                If Not CType(sender, TextBox).Text = String.Empty And e.KeyChar = "+" Then
+                If Not Me.Text = String.Empty And e.KeyChar = "+" Then
                     e.Handled = True
                 End If
-                If Not CType(sender, TextBox).Text = String.Empty And e.KeyChar = "-" Then
+                If Not Me.Text = String.Empty And e.KeyChar = "-" Then
                     e.Handled = True
                 End If
 
@@ -616,13 +615,13 @@ Public Class CustomTextBox
                 End If
                 ' At most one "(", one ")" and one "+" may be typed. Digits, "-" and whitespace
                 ' are not limited.
-                If CType(sender, TextBox).Text.Contains("(") And e.KeyChar = "(" Then
+                If Me.Text.Contains("(") And e.KeyChar = "(" Then
                     e.Handled = True
                 End If
-                If CType(sender, TextBox).Text.Contains(")") And e.KeyChar = ")" Then
+                If Me.Text.Contains(")") And e.KeyChar = ")" Then
                     e.Handled = True
                 End If
-                If CType(sender, TextBox).Text.Contains("+") And e.KeyChar = "+" Then
+                If Me.Text.Contains("+") And e.KeyChar = "+" Then
                     e.Handled = True
                 End If
 
@@ -631,7 +630,7 @@ Public Class CustomTextBox
 
             Case KTB_INPUTTYPES_SETTINGS.EmailAddress
                 ' Only one "@" is allowed. No other key is restricted for this type.
-                If CType(sender, TextBox).Text.Contains("@") And e.KeyChar = "@" Then
+                If Me.Text.Contains("@") And e.KeyChar = "@" Then
                     ' if only one arrobase is required then avoind  an second one!
                     e.Handled = True
                 End If
