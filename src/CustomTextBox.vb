@@ -76,8 +76,6 @@ Public Class CustomTextBox
 
 #Region " Local Variable Declarations here "
 
-    Dim mclrBackColorDisabled As Color = Color.Gainsboro
-    Dim mclrForeColorDisabled As Color = SystemColors.ControlText
     Private m_DisabledBackColor As Color = SystemColors.Control
     Private m_DisabledForeColor As Color = SystemColors.GrayText
 
