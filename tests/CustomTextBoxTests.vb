@@ -45,7 +45,7 @@ End Class
 
 Public Class CustomTextBoxTests
 
-    ' Job 1: each type keeps its own keys and swallows the rest; control keys always pass.
+    ' Each type keeps its own keys and swallows the rest; control keys always pass.
     <Theory>
     <InlineData(Kind.AlphaNumeric, "", Nothing, "aZ9 ", "-.@")>
     <InlineData(Kind.AlphabetsOnly, "", Nothing, "aZ ", "9-.")>
@@ -73,7 +73,6 @@ Public Class CustomTextBoxTests
         Next
     End Sub
 
-    ' Job 3.
     <Fact>
     Sub FocusPaintsEnterAndLeaveColours()
         Dim b As New Probe(Kind.Normal, "x") With {.EnterFocusColor = Color.Yellow, .LeaveFocusColor = Color.Green}
@@ -83,7 +82,6 @@ Public Class CustomTextBoxTests
         Assert.Equal(Color.Green, b.BackColor)
     End Sub
 
-    ' Job 4, and the empty optional box that keeps its colour and state.
     <Fact>
     Sub EmptyMandatoryBoxIsMarkedAndEmptyOptionalBoxIsLeftAlone()
         Dim b As New Probe(Kind.IntegerNumeric) With {.MandatoryField = True, .MandatoryColor = Color.Red, .IsValidated = True}
@@ -98,7 +96,7 @@ Public Class CustomTextBoxTests
         Assert.Empty(b.Messages.Concat(o.Messages))
     End Sub
 
-    ' Job 5: only numeric text of Currency and DecimalNumeric boxes is rounded, with no grouping.
+    ' Only numeric text of Currency and DecimalNumeric boxes is rounded, with no grouping.
     <Theory>
     <InlineData(Kind.Currency, Box.KTB_PRECISION_SETTINGS.OneDecimal, "12.345", "12.3")>
     <InlineData(Kind.DecimalNumeric, Box.KTB_PRECISION_SETTINGS.TwoDecimal, "5", "5.00")>
@@ -112,7 +110,7 @@ Public Class CustomTextBoxTests
         Assert.Equal(expected, b.Text)
     End Sub
 
-    ' Job 6: the text types are cased; the others keep their text.
+    ' The text types are cased; the others keep their text.
     <Theory>
     <InlineData(Kind.Normal, Box.KTB_AUTOFORMAT_SETTINGS.UpperCase, "ab c", "AB C")>
     <InlineData(Kind.AlphaNumeric, Box.KTB_AUTOFORMAT_SETTINGS.LowerCase, "Ab C9", "ab c9")>
@@ -124,7 +122,7 @@ Public Class CustomTextBoxTests
         Assert.Equal(expected, b.Text)
     End Sub
 
-    ' Job 7: a failed own pattern raises its message and stops the type check; a match lets it run.
+    ' A failed own pattern raises its message and stops the type check; a match lets it run.
     <Fact>
     Sub OwnPatternFailsFirstAndStopsTheTypeCheck()
         Dim b As New Probe(Kind.IntegerNumeric, "ab") With {.RegularExpression = "^\d{3}$", .RegularExpressionErrorMessage = "Three digits"}
@@ -141,7 +139,7 @@ Public Class CustomTextBoxTests
         Assert.Equal(2, b.Messages.Count)
     End Sub
 
-    ' Job 8: each type's pattern on Leave, with the text that passes, the text that fails and its message.
+    ' Each type's pattern on Leave, with the text that passes, the text that fails and its message.
     <Theory>
     <InlineData(Kind.IntegerNumeric, "-42", "+42", "Integers Values Expected..!!")>
     <InlineData(Kind.DecimalNumeric, "-4.2", "4.2.1", "Numeric Values Expected..!!")>
@@ -164,7 +162,7 @@ Public Class CustomTextBoxTests
         Assert.Equal({message}, b.Messages)
     End Sub
 
-    ' Job 10: Windows calls OnPaint once UserPaint is on; Mono never does, so the test calls it.
+    ' Windows calls OnPaint once UserPaint is on; Mono never does, so the test calls it.
     <Fact>
     Sub DisabledBoxIsDrawnInDisabledColours()
         Dim b As New Probe(Kind.Normal, "WWWW") With {.DisabledBackColor = Color.Navy, .DisabledForeColor = Color.Yellow, .Size = New Size(120, 30)}
@@ -186,7 +184,6 @@ Public Class CustomTextBoxTests
         Assert.Equal({back, fore}, {b.BackColor, b.ForeColor})
     End Sub
 
-    ' Job 11.
     <Fact>
     Sub ContainerDisposesTheBox()
         Dim owner As New Container()

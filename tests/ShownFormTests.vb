@@ -1,4 +1,4 @@
-' Jobs that need a real form shown on the X display, with a window manager that makes it active.
+' Tests that need a real form shown on the X display, with a window manager that makes it active.
 Public Class ShownFormTests
 
     ' Runs the form under Application.Run and each step on a timer tick until it returns True.
@@ -34,7 +34,7 @@ Public Class ShownFormTests
         Return count
     End Function
 
-    ' Job 2, with the balloon that the failed Leave check shows while ShowMessage is True (job 8).
+    ' It also looks for the balloon that the failed Leave check shows while ShowMessage is True.
     <Fact>
     Sub EnterMovesFocusOnAndRunsTheLeaveCheck()
         Dim form As New Form With {.ClientSize = New Size(300, 200)}
@@ -61,7 +61,6 @@ Public Class ShownFormTests
         Assert.True(Changed(before, after) > 500, "no balloon above the box")
     End Sub
 
-    ' Job 9.
     <Fact>
     Sub PopupBalloonShowsAboveTheBox()
         Dim form As New Form With {.ClientSize = New Size(300, 200)}
